@@ -229,10 +229,10 @@ Partial Friend Class frmPowerSlaver
                 cboNightTimePlan.SelectedIndex = i
             End If
 
-            ' remember the name of the plan that is currently active
+            ' remember the GUID of the plan that is currently active
             setPower = (policy.ToString = CurrentPlanGuid.ToString)
             If setPower Then
-                currentPlanVista = tmpComboName
+                currentPlanVista = sGuid
             End If
             i += 1
         Next
