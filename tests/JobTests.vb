@@ -6,6 +6,11 @@ Public Class JobTests
         Return list.Items.Cast(Of Object).Select(Function(item) item.ToString).OrderBy(Function(name) name).ToArray
     End Function
 
+    ''' <summary>The Name of the XP policy that powercfg made the active one.</summary>
+    Private Shared Function ActivePolicyName() As String
+        Return Registry.GetValue("HKEY_CURRENT_USER\Control Panel\PowerCfg\PowerPolicies\" & OnDisk(Registry.CurrentUser, PowerCfg), "Name", "")
+    End Function
+
     <Fact>
     Public Sub StartOnWindows7ListsThePlansAndSelectsTheSavedOrDefaultOnes()
         Install("7")
@@ -118,12 +123,11 @@ Public Class JobTests
         Settings.DayTimePlan = 2
         Settings.NightTimePlan = 4
         Dim form As PowerSlave.frmPowerSlaver = Start()
-        Dim dayPolicy As String = form.cboDayTimePlan.Text
-        Assert.Equal(dayPolicy, Registry.GetValue("HKEY_CURRENT_USER\Control Panel\PowerCfg\PowerPolicies\" & OnDisk(Registry.CurrentUser, PowerCfg), "Name", ""))
+        Assert.Equal(form.cboDayTimePlan.Text, ActivePolicyName())
         Assert.Equal({"Changing power plan"}, Balloons())
         SetDayWindow(form, False)
         Settle(500)
-        Assert.Equal(form.cboNightTimePlan.Text, Registry.GetValue("HKEY_CURRENT_USER\Control Panel\PowerCfg\PowerPolicies\" & OnDisk(Registry.CurrentUser, PowerCfg), "Name", ""))
+        Assert.Equal(form.cboNightTimePlan.Text, ActivePolicyName())
         Assert.Equal({"Changing power plan"}, Balloons())
         Settle(500)
         Assert.Empty(Balloons())
