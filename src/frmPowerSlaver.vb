@@ -89,7 +89,7 @@ Partial Friend Class frmPowerSlaver
             Case CurrOSName.Vista
                 SelectedDayPlanVista = My.Settings.VistaDayTimePlan
                 SelectedNightPlanVista = My.Settings.VistaNightTimePlan
-                Dim activePlanVista As Object = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\ControlSet001\Control\Power\User\Default\PowerSchemes", "ActivePowerScheme", "")
+                Dim activePlanVista As Object = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\ControlSet001\Control\Power\User\PowerSchemes", "ActivePowerScheme", "")
                 ' An empty saved GUID means none was saved yet, so the active scheme is used for
                 ' both plans.
                 If SelectedDayPlanVista = "" Then
@@ -102,11 +102,11 @@ Partial Friend Class frmPowerSlaver
                 SelectedDayPlanXP = My.Settings.DayTimePlan
                 SelectedNightPlanXP = My.Settings.NightTimePlan
                 Dim activePlanXP As Object = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Control Panel\PowerCfg", "CurrentPowerPolicy", 0)
-                ' A saved 0 counts as no saved value and is replaced by the active policy number.
-                If SelectedDayPlanXP = 0 Then
+                ' A saved -1 counts as no saved value and is replaced by the active policy number.
+                If SelectedDayPlanXP = -1 Then
                     SelectedDayPlanXP = CShort(activePlanXP)
                 End If
-                If SelectedNightPlanXP = 0 Then
+                If SelectedNightPlanXP = -1 Then
                     SelectedNightPlanXP = CShort(activePlanXP)
                 End If
         End Select
@@ -163,12 +163,18 @@ Partial Friend Class frmPowerSlaver
         Dim retval As String = ""
         ' Each subkey is one XP policy. Its position here is the index saved in
         ' DayTimePlan/NightTimePlan.
-        key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Control Panel").OpenSubKey("PowerCfg").OpenSubKey("PowerPolicies")
+        Dim activePolicy As Object = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Control Panel\PowerCfg", "CurrentPowerPolicy", "")
+        key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Control Panel\PowerCfg\PowerPolicies")
         For Each s As String In key.GetSubKeyNames
             policy = s
             cboDayTimePlan.Items.Add(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Control Panel\PowerCfg\PowerPolicies\" & policy.ToString, "Name", ""))
             cboNightTimePlan.Items.Add(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Control Panel\PowerCfg\PowerPolicies\" & policy.ToString, "Name", ""))
+            ' remember the position of the policy that is currently active
+            If policy = activePolicy.ToString Then
+                currentPlanXP = CShort(cboDayTimePlan.Items.Count - 1)
+            End If
         Next
+        key.Close()
         ' The saved index is a combo position, so it picks the same plan only while the subkey
         ' order stays the same. An index past the item count makes SelectedIndex throw.
         cboDayTimePlan.SelectedIndex = SelectedDayPlanXP
@@ -192,13 +198,13 @@ Partial Friend Class frmPowerSlaver
         Dim curplanname As String = ""
         Dim setPower As Boolean = False 'is the current Plan the same as the plan we want to set ?
         Dim sTime As String
-        sTime = Now.ToString("HH:mm:SS")
+        sTime = Now.ToString("HH:mm:ss")
         Dim sStart As String = tmStartTime.Value.ToString("HH:mm:00")
         Dim sEnd As String = tmEndTime.Value.ToString("HH:mm:00")
         ' Each subkey name is a scheme GUID, and it is stored with its display name in
-        ' VistaPowerSchemes. OpenSubKey returns Nothing for a missing key, so the chained call
+        ' VistaPowerSchemes. OpenSubKey returns Nothing for a missing key, so GetSubKeyNames
         ' throws if any level is absent.
-        key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SYSTEM").OpenSubKey("CurrentControlSet").OpenSubKey("Control").OpenSubKey("Power").OpenSubKey("User").OpenSubKey("PowerSchemes")
+        key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Control\Power\User\PowerSchemes")
         For Each s As String In key.GetSubKeyNames
             policy = s
             tmpname = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Power\User\PowerSchemes\" & policy.ToString, "FriendlyName", "")
@@ -236,6 +242,7 @@ Partial Friend Class frmPowerSlaver
             End If
             i += 1
         Next
+        key.Close()
 
     End Sub
     ' the following part is needed to change the icon to the tray
@@ -276,7 +283,7 @@ Partial Friend Class frmPowerSlaver
     End Sub
 
     Private Sub SetSchemeVista()
-        Dim sTime As String = Now.ToString("HH:mm:SS")
+        Dim sTime As String = Now.ToString("HH:mm:ss")
         Dim sStart As String = tmStartTime.Value.ToString("HH:mm:00")
         Dim sEnd As String = tmEndTime.Value.ToString("HH:mm:00")
         Dim setPower As Boolean = False ' is the current Plan the same as the plan we want to set ?
@@ -331,7 +338,7 @@ Partial Friend Class frmPowerSlaver
     End Sub
 
     Private Sub SetSchemeXP()
-        Dim sTime As String = Now.ToString("HH:mm:SS")
+        Dim sTime As String = Now.ToString("HH:mm:ss")
         Dim sStart As String = tmStartTime.Value.ToString("HH:mm:00")
         Dim sEnd As String = tmEndTime.Value.ToString("HH:mm:00")
         If sTime >= sStart And sTime <= sEnd Then

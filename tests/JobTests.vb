@@ -13,16 +13,16 @@ Public Class JobTests
 
     <Fact>
     Public Sub StartOnWindows7ListsThePlansAndSelectsTheSavedOrDefaultOnes()
-        Install("7")
+        Install("7", daytime:=False)
         Settings.VistaDayTimePlan = Balanced
-        SetValue(Registry.LocalMachine, "SYSTEM\ControlSet001\Control\Power\User\Default\PowerSchemes", "ActivePowerScheme", PowerSaver)
+        SetValue(Registry.LocalMachine, PowerSchemes, "ActivePowerScheme", PowerSaver)
         Dim form As PowerSlave.frmPowerSlaver = Start()
         Dim plans As String() = {"Balanced", "High performance", "Power saver", "Quiet evenings"}
         Assert.Equal(plans, Names(form.cboDayTimePlan))
         Assert.Equal(plans, Names(form.cboNightTimePlan))
         Assert.Equal(Balanced, form.cboDayTimePlan.SelectedItem.ToGuid)
         Assert.Equal(PowerSaver, form.cboNightTimePlan.SelectedItem.ToGuid)
-        Assert.Equal("Balanced", form.lblCurrentPlan.Text)
+        Assert.Equal("Power saver", form.lblCurrentPlan.Text)
         Assert.Equal("WINDOWS 7 PROFESSIONAL", form.lblOSVer.Text)
         Assert.Empty(Balloons())
     End Sub
@@ -72,14 +72,17 @@ Public Class JobTests
     Public Sub ApplyOnXPSavesTheIndexesAndMakesTheNightPolicyActive()
         Install("xp", daytime:=False)
         Dim form As PowerSlave.frmPowerSlaver = Start()
-        SelectItem(form.cboDayTimePlan, "Presentation")
+        form.cboDayTimePlan.SelectedIndex = 0
         SelectItem(form.cboNightTimePlan, "Max Battery")
         form.btnApply.PerformClick()
         Settle()
         Assert.Equal("5", OnDisk(Registry.CurrentUser, PowerCfg))
         Settings.Reload()
-        Assert.Equal(form.cboDayTimePlan.SelectedIndex, Settings.DayTimePlan)
+        Assert.Equal(0, Settings.DayTimePlan)
         Assert.Equal(form.cboNightTimePlan.SelectedIndex, Settings.NightTimePlan)
+        ' The next start sees the policy that powercfg made active, and keeps the first plan.
+        SetValue(Registry.CurrentUser, PowerCfg, "CurrentPowerPolicy", "5")
+        Assert.Equal(0, Start().cboDayTimePlan.SelectedIndex)
     End Sub
 
     <Fact>
@@ -120,8 +123,11 @@ Public Class JobTests
     <Fact>
     Public Sub TheScheduleSetsTheDayPolicyInsideTheWindowAndTheNightPolicyOutsideItOnXP()
         Install("xp")
-        Settings.DayTimePlan = 2
+        Settings.DayTimePlan = 0
         Settings.NightTimePlan = 4
+        ' The active policy is not the first in the list, so the day plan is a change.
+        Dim first As String = Registry.CurrentUser.OpenSubKey(PowerCfg & "\PowerPolicies").GetSubKeyNames.First
+        SetValue(Registry.CurrentUser, PowerCfg, "CurrentPowerPolicy", If(first = "1", "2", "1"))
         Dim form As PowerSlave.frmPowerSlaver = Start()
         Assert.Equal(form.cboDayTimePlan.Text, ActivePolicyName())
         Assert.Equal({"Changing power plan"}, Balloons())

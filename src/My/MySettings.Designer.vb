@@ -36,7 +36,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("-1")>  _
         Public Property DayTimePlan() As Long
             Get
                 Return CType(Me("DayTimePlan"),Long)
@@ -48,7 +48,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("0")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("-1")>  _
         Public Property NightTimePlan() As Long
             Get
                 Return CType(Me("NightTimePlan"),Long)
