@@ -140,7 +140,7 @@ Partial Friend Class frmPowerSlaver
                 Else
                     curplanname = answer.ToString
                 End If
-                lblCurrentPlan.Text = curplanname.ToString
+                lblCurrentPlan.Text = curplanname
             Case CurrOSName.XP
                 Try
                     ' CurrentPowerPolicy is the name of a PowerPolicies subkey. The plan name is
@@ -150,7 +150,7 @@ Partial Friend Class frmPowerSlaver
                     lblCurrentPlan.Text = answer.ToString()
 
                 Catch ex As System.Exception
-                    MsgBox("Unable to get current plan." & vbCr & ex.Message.ToString, MsgBoxStyle.Exclamation)
+                    MsgBox("Unable to get current plan." & vbCr & ex.Message, MsgBoxStyle.Exclamation)
                     lblCurrentPlan.Text = "Unknown"
                 End Try
         End Select
@@ -167,8 +167,8 @@ Partial Friend Class frmPowerSlaver
         key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Control Panel\PowerCfg\PowerPolicies")
         For Each s As String In key.GetSubKeyNames
             policy = s
-            cboDayTimePlan.Items.Add(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Control Panel\PowerCfg\PowerPolicies\" & policy.ToString, "Name", ""))
-            cboNightTimePlan.Items.Add(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Control Panel\PowerCfg\PowerPolicies\" & policy.ToString, "Name", ""))
+            cboDayTimePlan.Items.Add(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Control Panel\PowerCfg\PowerPolicies\" & policy, "Name", ""))
+            cboNightTimePlan.Items.Add(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Control Panel\PowerCfg\PowerPolicies\" & policy, "Name", ""))
             ' remember the position of the policy that is currently active
             If policy = activePolicy.ToString Then
                 currentPlanXP = CShort(cboDayTimePlan.Items.Count - 1)
@@ -207,8 +207,8 @@ Partial Friend Class frmPowerSlaver
         key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Control\Power\User\PowerSchemes")
         For Each s As String In key.GetSubKeyNames
             policy = s
-            tmpname = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Power\User\PowerSchemes\" & policy.ToString, "FriendlyName", "")
-            sGuid = policy.ToString
+            tmpname = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Power\User\PowerSchemes\" & policy, "FriendlyName", "")
+            sGuid = policy
             Debug.Print(sGuid)
             ' The same FriendlyName parsing as in ShowCurrentPlan, so a plan shows the same name
             ' in the label and in the combos.
@@ -222,21 +222,21 @@ Partial Friend Class frmPowerSlaver
             End If
             ' create a new class that consists of the name and the guid of the PowerScheme
             ' add the class to the comboBoxes
-            cboDayTimePlan.Items.Add(New VistaPowerSchemes(i, policy.ToString, tmpComboName))
-            cboNightTimePlan.Items.Add(New VistaPowerSchemes(i, policy.ToString, tmpComboName))
-            curplanname = policy.ToString
+            cboDayTimePlan.Items.Add(New VistaPowerSchemes(i, policy, tmpComboName))
+            cboNightTimePlan.Items.Add(New VistaPowerSchemes(i, policy, tmpComboName))
+            curplanname = policy
             ' also set cbo's if they match
-            setPower = (policy.ToString = SelectedDayPlanVista)
+            setPower = (policy = SelectedDayPlanVista)
             If setPower Then
                 cboDayTimePlan.SelectedIndex = i
             End If
-            setPower = (policy.ToString = SelectedNightPlanVista)
+            setPower = (policy = SelectedNightPlanVista)
             If setPower Then
                 cboNightTimePlan.SelectedIndex = i
             End If
 
             ' remember the GUID of the plan that is currently active
-            setPower = (policy.ToString = CurrentPlanGuid.ToString)
+            setPower = (policy = CurrentPlanGuid.ToString)
             If setPower Then
                 currentPlanVista = sGuid
             End If
@@ -297,15 +297,15 @@ Partial Friend Class frmPowerSlaver
                 strNewPlanGuid = CType(cboDayTimePlan.SelectedItem, VistaPowerSchemes).ToGuid
                 setPower = (currentPlanVista <> strNewPlanGuid)
                 If setPower Then
-                    NotifyIcon1.ShowBalloonTip(100, "Changing to daytime power plan", cboDayTimePlan.Text.ToString, ToolTipIcon.Info)
+                    NotifyIcon1.ShowBalloonTip(100, "Changing to daytime power plan", cboDayTimePlan.Text, ToolTipIcon.Info)
                     ' Storing the new GUID before the switch makes later ticks skip it, so the
                     ' balloon shows once per change.
                     currentPlanVista = strNewPlanGuid
                     Try
-                        Debug.Print(strNewPlanGuid.ToString)
+                        Debug.Print(strNewPlanGuid)
                         ' Shell returns at once without waiting, and powercfg's exit code is not
                         ' read. Only a failure to start the process reaches the Catch.
-                        Shell("powercfg -s """ & strNewPlanGuid.ToString & """", AppWinStyle.Hide, False)
+                        Shell("powercfg -s """ & strNewPlanGuid & """", AppWinStyle.Hide, False)
                     Catch ex As Exception
                         MsgBox("You don't have permission to change the registry setting.", MsgBoxStyle.Exclamation)
                         Me.Close()
@@ -320,11 +320,11 @@ Partial Friend Class frmPowerSlaver
                 strNewPlanGuid = CType(cboNightTimePlan.SelectedItem, VistaPowerSchemes).ToGuid
                 setPower = (currentPlanVista <> strNewPlanGuid)
                 If setPower Then
-                    NotifyIcon1.ShowBalloonTip(100, "Changing to nighttime power plan", cboNightTimePlan.Text.ToString, ToolTipIcon.Info)
+                    NotifyIcon1.ShowBalloonTip(100, "Changing to nighttime power plan", cboNightTimePlan.Text, ToolTipIcon.Info)
                     currentPlanVista = strNewPlanGuid
                     Try
-                        Debug.Print(strNewPlanGuid.ToString)
-                        Shell("powercfg -s """ & strNewPlanGuid.ToString & """", AppWinStyle.Hide, False)
+                        Debug.Print(strNewPlanGuid)
+                        Shell("powercfg -s """ & strNewPlanGuid & """", AppWinStyle.Hide, False)
                     Catch ex As Exception
                         MsgBox("You don't have permission to change the registry setting.", MsgBoxStyle.Exclamation)
                         Me.Close()
@@ -346,23 +346,23 @@ Partial Friend Class frmPowerSlaver
                 Try
                     ' The XP branch passes the plan name shown in the combo, quoted so a name with
                     ' spaces stays one argument.
-                    Shell("powercfg -s """ & cboDayTimePlan.Text.ToString & """", AppWinStyle.Hide, False)
+                    Shell("powercfg -s """ & cboDayTimePlan.Text & """", AppWinStyle.Hide, False)
                 Catch ex As Exception
                     MsgBox("You don't have rights to change the registry", MsgBoxStyle.Exclamation)
                     Me.Close()
                 End Try
-                NotifyIcon1.ShowBalloonTip(100, "Changing power plan", cboDayTimePlan.Text.ToString, ToolTipIcon.Info)
+                NotifyIcon1.ShowBalloonTip(100, "Changing power plan", cboDayTimePlan.Text, ToolTipIcon.Info)
                 currentPlanXP = CShort(cboDayTimePlan.SelectedIndex)
             End If
         Else
             If currentPlanXP <> cboNightTimePlan.SelectedIndex Then
                 Try
-                    Shell("powercfg -s """ & cboNightTimePlan.Text.ToString & """", AppWinStyle.Hide, False)
+                    Shell("powercfg -s """ & cboNightTimePlan.Text & """", AppWinStyle.Hide, False)
                 Catch ex As Exception
                     MsgBox("You don't have rights to change the registry", MsgBoxStyle.Exclamation)
                     Me.Close()
                 End Try
-                NotifyIcon1.ShowBalloonTip(100, "Changing power plan", cboNightTimePlan.Text.ToString, ToolTipIcon.Info)
+                NotifyIcon1.ShowBalloonTip(100, "Changing power plan", cboNightTimePlan.Text, ToolTipIcon.Info)
                 currentPlanXP = CShort(cboNightTimePlan.SelectedIndex)
             End If
         End If
@@ -378,7 +378,7 @@ Partial Friend Class frmPowerSlaver
 
     Private Sub SetOS()
         ' The name is upper-cased so the Contains checks do not depend on case.
-        Dim fullOS As String = UCase(My.Computer.Info.OSFullName.ToString)
+        Dim fullOS As String = UCase(My.Computer.Info.OSFullName)
         lblOSVer.Text = fullOS
         If fullOS.Contains("XP") Then
             CurrOS = CurrOSName.XP   ' XP
