@@ -158,15 +158,12 @@ Partial Friend Class frmPowerSlaver
     Private Sub LoadPowerSchemesXP()
         cboDayTimePlan.Items.Clear()
         cboNightTimePlan.Items.Clear()
-        Dim policy As String
         Dim key As Microsoft.Win32.RegistryKey
-        Dim retval As String = ""
         ' Each subkey is one XP policy. Its position here is the index saved in
         ' DayTimePlan/NightTimePlan.
         Dim activePolicy As Object = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Control Panel\PowerCfg", "CurrentPowerPolicy", "")
         key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Control Panel\PowerCfg\PowerPolicies")
-        For Each s As String In key.GetSubKeyNames
-            policy = s
+        For Each policy As String In key.GetSubKeyNames
             cboDayTimePlan.Items.Add(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Control Panel\PowerCfg\PowerPolicies\" & policy, "Name", ""))
             cboNightTimePlan.Items.Add(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Control Panel\PowerCfg\PowerPolicies\" & policy, "Name", ""))
             ' remember the position of the policy that is currently active
@@ -189,26 +186,15 @@ Partial Friend Class frmPowerSlaver
         cboDayTimePlan.Items.Clear()
         cboNightTimePlan.Items.Clear()
         Dim CurrentPlanGuid As Object = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\ControlSet001\Control\Power\User\PowerSchemes", "ActivePowerScheme", "")
-        Dim policy As String
         Dim key As Microsoft.Win32.RegistryKey
-        Dim retval As String = ""
         Dim tmpname As String = ""
-        Dim sGuid As String = ""
         Dim tmpComboName As String = ""
-        Dim curplanname As String = ""
-        Dim setPower As Boolean = False 'is the current Plan the same as the plan we want to set ?
-        Dim sTime As String
-        sTime = Now.ToString("HH:mm:ss")
-        Dim sStart As String = tmStartTime.Value.ToString("HH:mm:00")
-        Dim sEnd As String = tmEndTime.Value.ToString("HH:mm:00")
         ' Each subkey name is a scheme GUID, and it is stored with its display name in
         ' VistaPowerSchemes. OpenSubKey returns Nothing for a missing key, so GetSubKeyNames
         ' throws if any level is absent.
         key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Control\Power\User\PowerSchemes")
-        For Each s As String In key.GetSubKeyNames
-            policy = s
-            tmpname = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Power\User\PowerSchemes\" & policy, "FriendlyName", "")
-            sGuid = policy
+        For Each sGuid As String In key.GetSubKeyNames
+            tmpname = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SYSTEM\CurrentControlSet\Control\Power\User\PowerSchemes\" & sGuid, "FriendlyName", "")
             Debug.Print(sGuid)
             ' The same FriendlyName parsing as in ShowCurrentPlan, so a plan shows the same name
             ' in the label and in the combos.
@@ -222,22 +208,18 @@ Partial Friend Class frmPowerSlaver
             End If
             ' create a new class that consists of the name and the guid of the PowerScheme
             ' add the class to the comboBoxes
-            cboDayTimePlan.Items.Add(New VistaPowerSchemes(i, policy, tmpComboName))
-            cboNightTimePlan.Items.Add(New VistaPowerSchemes(i, policy, tmpComboName))
-            curplanname = policy
+            cboDayTimePlan.Items.Add(New VistaPowerSchemes(i, sGuid, tmpComboName))
+            cboNightTimePlan.Items.Add(New VistaPowerSchemes(i, sGuid, tmpComboName))
             ' also set cbo's if they match
-            setPower = (policy = SelectedDayPlanVista)
-            If setPower Then
+            If sGuid = SelectedDayPlanVista Then
                 cboDayTimePlan.SelectedIndex = i
             End If
-            setPower = (policy = SelectedNightPlanVista)
-            If setPower Then
+            If sGuid = SelectedNightPlanVista Then
                 cboNightTimePlan.SelectedIndex = i
             End If
 
             ' remember the GUID of the plan that is currently active
-            setPower = (policy = CurrentPlanGuid.ToString)
-            If setPower Then
+            If sGuid = CurrentPlanGuid.ToString Then
                 currentPlanVista = sGuid
             End If
             i += 1
@@ -286,7 +268,6 @@ Partial Friend Class frmPowerSlaver
         Dim sTime As String = Now.ToString("HH:mm:ss")
         Dim sStart As String = tmStartTime.Value.ToString("HH:mm:00")
         Dim sEnd As String = tmEndTime.Value.ToString("HH:mm:00")
-        Dim setPower As Boolean = False ' is the current Plan the same as the plan we want to set ?
         ' Times are compared as strings. Zero-padded 24-hour hours and minutes keep text order
         ' equal to clock order, e.g. "09:30" < "17:00". Both ends of the window count as daytime.
         If sTime >= sStart And sTime <= sEnd Then
@@ -295,8 +276,7 @@ Partial Friend Class frmPowerSlaver
             ' below then leaves the plan unchanged for this tick.
             Try
                 strNewPlanGuid = CType(cboDayTimePlan.SelectedItem, VistaPowerSchemes).ToGuid
-                setPower = (currentPlanVista <> strNewPlanGuid)
-                If setPower Then
+                If currentPlanVista <> strNewPlanGuid Then
                     NotifyIcon1.ShowBalloonTip(100, "Changing to daytime power plan", cboDayTimePlan.Text, ToolTipIcon.Info)
                     ' Storing the new GUID before the switch makes later ticks skip it, so the
                     ' balloon shows once per change.
@@ -318,8 +298,7 @@ Partial Friend Class frmPowerSlaver
             Dim strNewPlanGuid As String
             Try
                 strNewPlanGuid = CType(cboNightTimePlan.SelectedItem, VistaPowerSchemes).ToGuid
-                setPower = (currentPlanVista <> strNewPlanGuid)
-                If setPower Then
+                If currentPlanVista <> strNewPlanGuid Then
                     NotifyIcon1.ShowBalloonTip(100, "Changing to nighttime power plan", cboNightTimePlan.Text, ToolTipIcon.Info)
                     currentPlanVista = strNewPlanGuid
                     Try
